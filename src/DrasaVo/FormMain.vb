@@ -241,17 +241,17 @@ Public Class FormMain
             Exit Sub
 
         Else
-            ProgrammInstallPath = iniReader.GetIniValue("RegistryProperties", "PathPropertiesRegistry", VersionDataAppConfigLocation)
+            ProgrammInstallPath = ReadINI(VersionDataAppConfigLocation, "RegistryProperties", "PathPropertiesRegistry")
             ProgrammPath = My.Computer.Registry.GetValue(ProgrammInstallPath, "Base", "")
 
-            UninstallPropertiesRegistry = iniReader.GetIniValue("RegistryProperties", "UninstallPropertiesRegistry", VersionDataAppConfigLocation)
-            UninstallPropertiesRegistryID = iniReader.GetIniValue("RegistryPropertiesValue", "UninstallPropertiesRegistryID", VersionDataAppConfigLocation)
-            MyNewVersion = iniReader.GetIniValue("SoftwareValues", "Version", VersionDataAppConfigLocation)
-            InstallPropertiesRegistry = iniReader.GetIniValue("RegistryProperties", "InstallPropertiesRegistry", VersionDataAppConfigLocation)
-            InstallPropertiesID = iniReader.GetIniValue("RegistryPropertiesValue", "InstallPropertiesID", VersionDataAppConfigLocation)
-            PathVersionValue = iniReader.GetIniValue("RegistryProperties", "PathVersionValue", VersionDataAppConfigLocation)
-            OfficialName = iniReader.GetIniValue("SoftwareValues", "OfficialName", VersionDataAppConfigLocation)
-            PathOfficialNameValue = iniReader.GetIniValue("RegistryProperties", "PathOfficialNameValue", VersionDataAppConfigLocation)
+            UninstallPropertiesRegistry = ReadINI(VersionDataAppConfigLocation, "RegistryProperties", "UninstallPropertiesRegistry")
+            UninstallPropertiesRegistryID = ReadINI(VersionDataAppConfigLocation, "RegistryPropertiesValue", "UninstallPropertiesRegistryID")
+            MyNewVersion = ReadINI(VersionDataAppConfigLocation, "SoftwareValues", "Version")
+            InstallPropertiesRegistry = ReadINI(VersionDataAppConfigLocation, "RegistryProperties", "InstallPropertiesRegistry")
+            InstallPropertiesID = ReadINI(VersionDataAppConfigLocation, "RegistryPropertiesValue", "InstallPropertiesID")
+            PathVersionValue = ReadINI(VersionDataAppConfigLocation, "RegistryProperties", "PathVersionValue")
+            OfficialName = ReadINI(VersionDataAppConfigLocation, "SoftwareValues", "OfficialName")
+            PathOfficialNameValue = ReadINI(VersionDataAppConfigLocation, "RegistryProperties", "PathOfficialNameValue")
 
             DirToCopyBackup = LocationForBackup & "\%Baseuser Backup"
 
@@ -484,7 +484,7 @@ Public Class FormMain
                                   My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders", "Startup", "C:\ProgramData\Microsoft\Windows\Start Menu\Programs\Startup"),
                                   "C:\ProgramData\Microsoft\Windows\Start Menu\Programs\Startup"}
 
-        Dim ArraySoftwareName As String() = {iniReader.GetIniValue("AddSoftware", "OriginalAddSoftwareFileName", VersionDataAppConfigLocation), "EQUIN® BASIC", "IXLAZA HORSE", "IXLAZA MNLS Entwicklungssystem", "IXLAZA HUMAN expert", "IXLAZA HUMAN plus", "IXLAZA HUMAN basic", "IXLAZA HUMAN psych",
+        Dim ArraySoftwareName As String() = {ReadINI(VersionDataAppConfigLocation, "AddSoftware", "OriginalAddSoftwareFileName"), "EQUIN® BASIC", "IXLAZA HORSE", "IXLAZA MNLS Entwicklungssystem", "IXLAZA HUMAN expert", "IXLAZA HUMAN plus", "IXLAZA HUMAN basic", "IXLAZA HUMAN psych",
                                                  "OBERON® Pathfinder", "OBERON® Mediator", "OBERON® Indagator", "OBERON® Indagator Psyche", "OBERON® Indagator Psyche",
                                                  "IXLAZA® HORSE", "IXLAZA® MNLS Entwicklungssystem", "IXLAZA MNLS Entwicklungssystem", "IXLAZA® HUMAN expert", "IXLAZA® HUMAN plus", "IXLAZA® HUMAN basic", "IXLAZA® HUMAN psych",
                                                  "Backup IXLAZA Software (IXLAZA HUMAN expert)", "Backup IXLAZA Software"}
@@ -676,7 +676,7 @@ Public Class FormMain
             If ConfigFileDirectory = "" Then ConfigFileDirectory = WorkLocation & "\Config.ini"
             Try
 
-                Dim ProgrammInstallPath = iniReader.GetIniValue("RegistryProperties", "PathPropertiesRegistry", ConfigFileDirectory)
+                Dim ProgrammInstallPath = ReadINI(ConfigFileDirectory, "RegistryProperties", "PathPropertiesRegistry")
 
                 GetDirectoryFilesListAndDelete("C:\Users\Public\Desktop", ProgrammInstallPath)
                 GetDirectoryFilesListAndDelete(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders", "Desktop", "C:\Users\Public\Desktop"), ProgrammInstallPath)
@@ -770,6 +770,63 @@ Public Class FormMain
 
     End Function
 
+    Public Function Downloadinfo(ByVal n As Integer) As Boolean
+        Dim Lng As String = ""
+        If My.Settings.SoftwareLngVersion.NativeName = CultureInfo.GetCultureInfo("de-DE").NativeName Then
+            Lng = "Deutsch"
+        ElseIf My.Settings.SoftwareLngVersion.NativeName = CultureInfo.GetCultureInfo("en-GB").NativeName Then
+            Lng = "English"
+        End If
+        Dim ConfigUrl As String = ListInfo.GetUrlDataAppConfig(MySoftware, Lng, GlobalVersionPathWay, Beta)
+        Dim Reason As String = My.Resources.MyStrings.UpdateNotAvailable
+
+        If ConfigUrl <> "" Then
+            Try
+                Using Client As New WebClient
+                    Client.Credentials = New NetworkCredential(WebClientName, WebClientPassword)
+                    Client.DownloadFile(ConfigUrl, VersionDataAppConfigLocation)
+                End Using
+                Return True
+            Catch ex As Exception
+                Reason = My.Resources.MyStrings.NoConnectToServer
+            End Try
+        End If
+
+        If n = 1 Then
+            MsgBox(Reason)
+        Else
+            LabelStatus.Text = LabelStatus.Text & " - " & Reason
+        End If
+        Return False
+    End Function
+
+    Public Sub MeUpdate(ByVal n As Integer)
+        If DeleteVersionFile() = False Then Exit Sub
+        Try
+            Using Client As New WebClient
+                Client.Credentials = New NetworkCredential(WebClientName, WebClientPassword)
+                Client.DownloadFile(MyVersionURL, MySoftwareVersionLocation)
+                Dim ServerVersion As New Version(File.ReadAllText(MySoftwareVersionLocation).Trim())
+
+                If ServerVersion.CompareTo(My.Application.Info.Version) <= 0 Then
+                    If n = 1 Then MsgBox(My.Resources.MyStrings.WOW_VersionIsActuel)
+                    Exit Sub
+                End If
+
+                If MsgBox(My.Resources.MyStrings.IFoundNewVersion & ServerVersion.ToString & My.Resources.MyStrings.IFoundNewVersion1, MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Yes Then
+                    LabelStatus.Text = My.Resources.MyStrings.WOW_HaveNewVersion1 & ServerVersion.ToString & My.Resources.MyStrings.WOW_HaveNewVersion2
+                    Refresh()
+                    Client.DownloadFile(MySoftwareURL, MySoftwareLocation)
+                    MsgBox(My.Resources.MyStrings.INeedCloseForUpdate, MsgBoxStyle.Information)
+                    Process.Start("msiexec", "/i """ & MySoftwareLocation & """")
+                    Close()
+                End If
+            End Using
+        Catch ex As Exception
+            If n = 1 Then MsgBox(My.Resources.MyStrings.NoConnectToServer)
+        End Try
+    End Sub
+
     Public Sub GetUpdateversion()
         If DeleteVersionFile() <> False Then
             Try
@@ -778,10 +835,10 @@ Public Class FormMain
                     Exit Sub
                 End If
 
-                MyNewVersion = iniReader.GetIniValue("SoftwareValues", "Version", VersionDataAppConfigLocation)
-                UninstallPropertiesRegistry = iniReader.GetIniValue("RegistryProperties", "UninstallPropertiesRegistry", VersionDataAppConfigLocation)
-                UninstallPropertiesRegistryID = iniReader.GetIniValue("RegistryPropertiesValue", "UninstallPropertiesRegistryID", VersionDataAppConfigLocation)
-                PathVersionValue = iniReader.GetIniValue("RegistryProperties", "PathVersionValue", VersionDataAppConfigLocation)
+                MyNewVersion = ReadINI(VersionDataAppConfigLocation, "SoftwareValues", "Version")
+                UninstallPropertiesRegistry = ReadINI(VersionDataAppConfigLocation, "RegistryProperties", "UninstallPropertiesRegistry")
+                UninstallPropertiesRegistryID = ReadINI(VersionDataAppConfigLocation, "RegistryPropertiesValue", "UninstallPropertiesRegistryID")
+                PathVersionValue = ReadINI(VersionDataAppConfigLocation, "RegistryProperties", "PathVersionValue")
                 If MyNewVersion = My.Computer.Registry.GetValue(UninstallPropertiesRegistry & UninstallPropertiesRegistryID, PathVersionValue, "") Then
 
                     LabelStatus.Text = LabelStatus.Text & My.Resources.MyStrings.TextVersion & MyNewVersion
@@ -906,7 +963,7 @@ Public Class FormMain
         End Using
 
         If Downloadinfo(1) = True Then
-            ZipInstallPackReadFile = WorkLocation & " \TempSoftware\" & iniReader.GetIniValue("SoftwareValues", "InstallPack", VersionDataAppConfigLocation)
+            ZipInstallPackReadFile = WorkLocation & " \TempSoftware\" & ReadINI(VersionDataAppConfigLocation, "SoftwareValues", "InstallPack")
 
             MsgBox(My.Resources.MyStrings.ImNeedCloseForInstallSoftware, MsgBoxStyle.Information + MsgBoxStyle.SystemModal)
 
@@ -932,7 +989,12 @@ Public Class FormMain
 #End Region
 
     Private Sub EntfernenDesProgrammsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EntfernenDesProgrammsToolStripMenuItem.Click
+        ProgrammPath = My.Computer.Registry.GetValue(ReadINI(VersionDataAppConfigLocation, "RegistryProperties", "PathPropertiesRegistry"), "Base", "")
+        LabelStatus.Text = My.Resources.MyStrings.StartDelete
+        Refresh()
         Process.Start("appwiz.cpl")
+        LabelStatus.Text = My.Resources.MyStrings.DeleteSoft & ReadINI(VersionDataAppConfigLocation, "SoftwareValues", "OfficialName") & My.Resources.MyStrings.DeleteSoft1
+        TimerDeleteFile.Enabled = True
     End Sub
 
     Private Sub TimerDelayStart_Tick(sender As Object, e As EventArgs) Handles TimerDelayStart.Tick
@@ -998,8 +1060,8 @@ Public Class FormMain
             Dim DeviceNumber As String = ""
 
             Try
-                ID = iniReader.GetIniValue("SoftwareProperty", "HashCode", VersionLicenseFileDirectory)
-                DeviceNumber = iniReader.GetIniValue("SoftwareProperty", "UniqueNumber", VersionLicenseFileDirectory)
+                ID = ReadINI(VersionLicenseFileDirectory, "SoftwareProperty", "HashCode")
+                DeviceNumber = ReadINI(VersionLicenseFileDirectory, "SoftwareProperty", "UniqueNumber")
             Catch ex2 As Exception
                 MsgBox(My.Resources.MyStrings.KeyNotWork)
                 Exit Sub
@@ -1018,7 +1080,7 @@ Public Class FormMain
 
                 If ID = "0" Then
 
-                    ID = Crypt.EncryptHash(DeviceID, ListInfo.GetHash(iniReader.GetIniValue("SoftwareValues", "VersionID", VersionLicenseFileDirectory)))
+                    ID = Crypt.EncryptHash(DeviceID, ListInfo.GetHash(ReadINI(VersionLicenseFileDirectory, "SoftwareValues", "VersionID")))
                     ModuleINIScript.WriteINI(VersionLicenseFileDirectory, "SoftwareProperty", "HashCode", ID)
 
                     Using zip2 As ZipFile = ZipFile.Read(UpdateFileExists)
@@ -1039,10 +1101,10 @@ Public Class FormMain
 
                     End Using
                     Update = True
-                ElseIf ID = Crypt.EncryptHash(DeviceID, ListInfo.GetHash(iniReader.GetIniValue("SoftwareValues", "VersionID", VersionLicenseFileDirectory))) Then
+                ElseIf ID = Crypt.EncryptHash(DeviceID, ListInfo.GetHash(ReadINI(VersionLicenseFileDirectory, "SoftwareValues", "VersionID"))) Then
                     Update = True
                 Else
-                    MsgBox(ID & "  -  " & Crypt.EncryptHash(DeviceID, ListInfo.GetHash(iniReader.GetIniValue("SoftwareValues", "VersionID", VersionLicenseFileDirectory))))
+                    MsgBox(ID & "  -  " & Crypt.EncryptHash(DeviceID, ListInfo.GetHash(ReadINI(VersionLicenseFileDirectory, "SoftwareValues", "VersionID"))))
                     MsgBox(My.Resources.MyStrings.KeyInvalid)
                 End If
 
@@ -1051,17 +1113,17 @@ Public Class FormMain
                     LabelStatus.Text = My.Resources.MyStrings.Loading1
                     Refresh()
 
-                    ProgrammInstallPath = iniReader.GetIniValue("RegistryProperties", "PathPropertiesRegistry", ConfigFileDirectory)
+                    ProgrammInstallPath = ReadINI(ConfigFileDirectory, "RegistryProperties", "PathPropertiesRegistry")
                     ProgrammPath = My.Computer.Registry.GetValue(ProgrammInstallPath, "Base", "")
 
-                    UninstallPropertiesRegistry = iniReader.GetIniValue("RegistryProperties", "UninstallPropertiesRegistry", ConfigFileDirectory)
-                    UninstallPropertiesRegistryID = iniReader.GetIniValue("RegistryPropertiesValue", "UninstallPropertiesRegistryID", ConfigFileDirectory)
-                    MyNewVersion = iniReader.GetIniValue("SoftwareValues", "Version", ConfigFileDirectory)
-                    InstallPropertiesRegistry = iniReader.GetIniValue("RegistryProperties", "InstallPropertiesRegistry", ConfigFileDirectory)
-                    InstallPropertiesID = iniReader.GetIniValue("RegistryPropertiesValue", "InstallPropertiesID", ConfigFileDirectory)
-                    PathVersionValue = iniReader.GetIniValue("RegistryProperties", "PathVersionValue", ConfigFileDirectory)
-                    OfficialName = iniReader.GetIniValue("SoftwareValues", "OfficialName", ConfigFileDirectory)
-                    PathOfficialNameValue = iniReader.GetIniValue("RegistryProperties", "PathOfficialNameValue", ConfigFileDirectory)
+                    UninstallPropertiesRegistry = ReadINI(ConfigFileDirectory, "RegistryProperties", "UninstallPropertiesRegistry")
+                    UninstallPropertiesRegistryID = ReadINI(ConfigFileDirectory, "RegistryPropertiesValue", "UninstallPropertiesRegistryID")
+                    MyNewVersion = ReadINI(ConfigFileDirectory, "SoftwareValues", "Version")
+                    InstallPropertiesRegistry = ReadINI(ConfigFileDirectory, "RegistryProperties", "InstallPropertiesRegistry")
+                    InstallPropertiesID = ReadINI(ConfigFileDirectory, "RegistryPropertiesValue", "InstallPropertiesID")
+                    PathVersionValue = ReadINI(ConfigFileDirectory, "RegistryProperties", "PathVersionValue")
+                    OfficialName = ReadINI(ConfigFileDirectory, "SoftwareValues", "OfficialName")
+                    PathOfficialNameValue = ReadINI(ConfigFileDirectory, "RegistryProperties", "PathOfficialNameValue")
 
                     DirToCopyBackup = LocationForBackup & "\%Baseuser Backup"
 
@@ -1123,7 +1185,7 @@ Public Class FormMain
     End Sub
 
     Private Sub TimerDeleteFile_Tick(sender As Object, e As EventArgs) Handles TimerDeleteFile.Tick
-        If File.Exists(ProgrammPath) = False Then
+        If Directory.Exists(ProgrammPath) = False Then
             TimerDeleteFile.Enabled = False
             Dim ProgrammName As String = ""
             If My.Settings.SoftwareLngVersion.NativeName = CultureInfo.GetCultureInfo("de-DE").NativeName Then
@@ -1188,16 +1250,16 @@ Public Class FormMain
 
     'Shortcuts----------------------
     Public Sub CreateShortcut()
-        Dim IcoAddSoftwareFileName As Object = iniReader.GetIniValue("AddSoftware", "IcoAddSoftwareFileName", VersionDataAppConfigLocation)
-        Dim OriginalAddSoftwareFileName As Object = iniReader.GetIniValue("AddSoftware", "OriginalAddSoftwareFileName", VersionDataAppConfigLocation)
-        Dim ShortcutAddSoftwareFileName As Object = iniReader.GetIniValue("AddSoftware", "ShortcutAddSoftwareFileName", VersionDataAppConfigLocation)
-        Dim AddSoftwareAutostart As Object = iniReader.GetIniValue("AddSoftware", "AddSoftwareAutostart", VersionDataAppConfigLocation)
-        Dim OriginalFileName As Object = iniReader.GetIniValue("SoftwareValues", "OriginalFileName", VersionDataAppConfigLocation)
+        Dim IcoAddSoftwareFileName As Object = ReadINI(VersionDataAppConfigLocation, "AddSoftware", "IcoAddSoftwareFileName")
+        Dim OriginalAddSoftwareFileName As Object = ReadINI(VersionDataAppConfigLocation, "AddSoftware", "OriginalAddSoftwareFileName")
+        Dim ShortcutAddSoftwareFileName As Object = ReadINI(VersionDataAppConfigLocation, "AddSoftware", "ShortcutAddSoftwareFileName")
+        Dim AddSoftwareAutostart As Object = ReadINI(VersionDataAppConfigLocation, "AddSoftware", "AddSoftwareAutostart")
+        Dim OriginalFileName As Object = ReadINI(VersionDataAppConfigLocation, "SoftwareValues", "OriginalFileName")
 
         Dim OriginalExeFileName As String = ""
 
         Try
-            OriginalExeFileName = iniReader.GetIniValue("SoftwareValues", "OriginalExeFileName", VersionDataAppConfigLocation)
+            OriginalExeFileName = ReadINI(VersionDataAppConfigLocation, "SoftwareValues", "OriginalExeFileName")
         Catch ex As Exception
         End Try
 
@@ -1256,7 +1318,7 @@ Public Class FormMain
                 Do
 
                     INIstring = z & "-Command"
-                    INIgetvalue1 = iniReader.GetIniValue("Software\RocketDock\Icons", INIstring, PathRocketDockSettingsini)
+                    INIgetvalue1 = ReadINI(PathRocketDockSettingsini, "Software\RocketDock\Icons", INIstring)
 
                     If ShortcutNewPath = INIgetvalue1 Then
                         ModuleINIScript.WriteINI(PathRocketDockSettingsini, "Software\RocketDock\Icons", z & "-Title",

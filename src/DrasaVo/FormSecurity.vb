@@ -9,7 +9,7 @@ Public Class FormSecurity
     Dim MainUrl = "ftp://user@updates.example/UpdateMV/DrasaVo/Numbers/Up"
     Private Sub ButtonUseKey_Click(sender As System.Object, e As System.EventArgs) Handles ButtonUseKey.Click
         AutoClose = True
-        CheckPresenceDeviceKey()
+        CheckPresenceDeviceKey(True)
     End Sub
 
     Private Sub FormSecurity_Closed(sender As System.Object, e As System.EventArgs) Handles Me.Closing
@@ -52,6 +52,52 @@ Public Class FormSecurity
             End If
 
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Looks the device number up on the licence server and sets FormMain's product, version path
+    ''' and languages. UserAsked is True when the button was pressed, so an empty number is told.
+    ''' </summary>
+    Sub CheckPresenceDeviceKey(Optional ByVal UserAsked As Boolean = False)
+        FormMain.GlobalVersionPathWay = ComboBoxVersion.Text
+        ComboBoxVersionSetVersion(ComboBoxVersion.SelectedIndex)
+        MyNumbersUrl = MainUrl + FormMain.GlobalVersionPathWay + "/"
+
+        If TextBoxDeviceNumber.Text = "" Then
+            If UserAsked Then MsgBox(My.Resources.MyStrings.InsertKey)
+            Exit Sub
+        End If
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\WELSAVEX\UpdateManager\1.0", "DeviceNumber", TextBoxDeviceNumber.Text)
+
+        Dim KeyFile As String = FormMain.WorkLocation & "\" & TextBoxDeviceNumber.Text & ".ini"
+        Try
+            Using Client As New Net.WebClient
+                Client.Credentials = New Net.NetworkCredential(FormMain.WebClientName, FormMain.WebClientPassword)
+                Client.DownloadFile(MyNumbersUrl & TextBoxDeviceNumber.Text & ".ini", KeyFile)
+            End Using
+            DeviceKey = ReadINI(KeyFile, "SoftwareProperty", "HashCode")
+            FormMain.MySoftware = GetTrueIDSoftware(GetProductKey(), DeviceKey)
+        Catch ex As Exception
+            FormMain.MySoftware = 0
+            FormMain.LabelStatus.Text = My.Resources.MyStrings.ServerSleepOrNoKey
+            FormMain.ButtonOnOff(False)
+            Exit Sub
+        End Try
+
+        If FormMain.MySoftware = 0 Then
+            FormMain.LabelStatus.Text = My.Resources.MyStrings.KeyInvalid
+            FormMain.ButtonOnOff(False)
+        Else
+            FormMain.LabelStatus.Text = My.Resources.MyStrings.SoftActivirt & ListInfo.GetProgrammName(FormMain.MySoftware, "Deutsch")
+            FormMain.ButtonOnOff(True)
+            CheckAvailableLng()
+        End If
+    End Sub
+
+    ' "True" or "False" for each language in which the update server holds the product.
+    Sub CheckAvailableLng()
+        FormMain.DeLng = FormMain.CheckIfFtpFileExists(ListInfo.GetUrlDataAppConfig(FormMain.MySoftware, "Deutsch", FormMain.GlobalVersionPathWay, FormMain.Beta)).ToString
+        FormMain.EngLng = FormMain.CheckIfFtpFileExists(ListInfo.GetUrlDataAppConfig(FormMain.MySoftware, "English", FormMain.GlobalVersionPathWay, FormMain.Beta)).ToString
     End Sub
 
     Function GetProductKey()
