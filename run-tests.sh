@@ -11,9 +11,10 @@ xunit="mono $HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.
 work=$(mktemp -d)
 server=$("$root/stubs/ftp-server.sh" "$work/updates")
 trap 'kill $server; rm -rf "$work"' EXIT
-mkdir -p "$work/Temp"
+# The Windows folders that the program names with a drive letter, as folders of that name here.
+mkdir -p "$work/Temp" "$work/"'C:\Users\Public\Desktop' "$work/"'C:\ProgramData\Microsoft\Windows\Start Menu\Programs\Startup'
 status=0
-(cd "$work" && FTP_ROOT="$work/updates" TEMP="$work/Temp" STUBS_LOG="$work/stubs.log" PATH="$root/stubs/bin:$PATH" \
+(cd "$work" && WORK="$work" FTP_ROOT="$work/updates" TEMP="$work/Temp" STUBS_LOG="$work/stubs.log" PATH="$root/stubs/bin:$PATH" \
   timeout 1200 xvfb-run -a $xunit "$root/tests/AppTests/bin/Debug/net48/AppTests.dll" -parallel none -noshadow) || status=1
 HOME="$work" $xunit "$root/tests/UpdateManager.Tests/bin/Debug/net48/UpdateManager.Tests.dll" || status=1
 exit $status

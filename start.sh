@@ -8,7 +8,8 @@ root=$(cd "$(dirname "$0")" && pwd)
 work=${DRASAVO_WORK:-$HOME/DrasaVo}
 updates=$(realpath -m "${1:-$work/updates}")
 dotnet build "$root/src/App.vbproj" -nologo -v q
-mkdir -p "$work/Temp"
+# The Windows folders that the program names with a drive letter, as folders of that name here.
+mkdir -p "$work/Temp" "$work/"'C:\Users\Public\Desktop' "$work/"'C:\ProgramData\Microsoft\Windows\Start Menu\Programs\Startup'
 server=$("$root/stubs/ftp-server.sh" "$updates")
 trap 'kill $server' EXIT
 export TEMP="$work/Temp" STUBS_LOG="$work/stubs.log" PATH="$root/stubs/bin:$PATH"

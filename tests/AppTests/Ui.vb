@@ -67,6 +67,9 @@ Module Ui
     End Function
 
     Private Sub Start()
+        ' The program's drive-letter folders are folders of that name in the working folder, which
+        ' the runner leaves for the tests' own folder.
+        Environment.CurrentDirectory = Environment.GetEnvironmentVariable("WORK")
         Dim Ready As New ManualResetEvent(False)
         Dim UiThread As New Thread(Sub()
                                        Host = New Control()

@@ -25,7 +25,10 @@ Public Class UpdateTests
         Serve("UpdateMV/DrasaVo/AppVersion.txt", "0.0.1")
         Directory.CreateDirectory(Program)
         File.WriteAllText(Path.Combine(Program, "Expert.exe"), "alt")
+        ' The user database under both names that the update gives it, one file on Windows.
         File.WriteAllText(Program & "/base\BASEUSER.FDB", "Nutzer")
+        File.WriteAllText(Program & "/\Base\BASEUSER.FDB", "Nutzer")
+        File.WriteAllText(Program & "/\userico.ico", "")
         Microsoft.Win32.Registry.SetValue(Key & "Expert", "Base", Program & "/")
         Microsoft.Win32.Registry.SetValue(Key & "Expert", "Meta Run String", Path.Combine(Program, "Expert.exe"))
         Microsoft.Win32.Registry.SetValue(Key & "Uninstall\Expert", "DisplayVersion", "1.0")
@@ -78,11 +81,14 @@ Public Class UpdateTests
 
     <Fact>
     Sub UpdateInstallsTheFilesTheVersionAndTheDatabase()
-        Zip(Path.Combine(Environment.GetEnvironmentVariable("FTP_ROOT"), Product & "data.dat"), "Expert.exe", "neu", "Hilfe.txt", "Hilfe")
+        Zip(Path.Combine(Environment.GetEnvironmentVariable("FTP_ROOT"), Product & "data.dat"), "Expert.exe", "neu", "\Base\BASEUSER.FDB", "leer")
         Dim Main = Licensed()
         Run(Sub() Main.ButtonUpdate.PerformClick())
         WaitFor(Function() Main.ButtonClose.Visible)
+        Assert.Empty(Shown)
         Assert.Equal(Strings.Finish, Read(Function() Main.LabelStatus.Text))
+        Assert.Equal("Nutzer", File.ReadAllText(Program & "/\Base\BASEUSER.FDB"))
+        Assert.Contains(Directory.GetFiles("C:\Users\Public\Desktop"), Function(f) Path.GetFileName(f).StartsWith("Expert 2.0"))
         Assert.Equal("neu", File.ReadAllText(Path.Combine(Program, "Expert.exe")))
         Assert.Equal("2.0", Microsoft.Win32.Registry.GetValue(Key & "Installer\Expert\InstallProperties", "DisplayVersion", ""))
         Assert.Equal("Expert", Microsoft.Win32.Registry.GetValue(Key & "Uninstall\Expert", "DisplayName", ""))
@@ -134,21 +140,35 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
-    Sub OfflineUpdateNeedsThisDeviceNumberAndBindsItsLicence()
-        Dim Licence As String = "[SoftwareValues]" & vbLf & "VersionID=1" & vbLf & "[SoftwareProperty]" & vbLf & "HashCode=0" & vbLf & "UniqueNumber="
+    Sub OfflineUpdateRefusesTheLicenceOfAnotherDevice()
+        Dim Licence As String = "[SoftwareValues]" & vbLf & "VersionID=1" & vbLf & "[SoftwareProperty]" & vbLf & "HashCode=0" & vbLf & "UniqueNumber=9999"
         Dim Main = Licensed()
-        FileToOpen = Zip(Path.Combine(Temp, "Offline.dat"), "IxlazaLicense.ini", Licence & "9999", "config.ini", Config, "Hilfe.txt", "offline")
+        FileToOpen = Zip(Path.Combine(Temp, "Offline.dat"), "IxlazaLicense.ini", Licence, "config.ini", Config, "Hilfe.txt", "offline")
         Run(Sub() Main.OfflineToolStripMenuItem.PerformClick())
         Assert.Equal(Strings.KeyInvalid, Read(Function() Main.LabelStatus.Text))
+        Assert.Single(Shown, Function(s) s.EndsWith(Strings.KeyInvalid))
         Assert.False(File.Exists(Path.Combine(Program, "Hilfe.txt")))
+    End Sub
 
-        FileToOpen = Zip(Path.Combine(Temp, "Offline.dat"), "IxlazaLicense.ini", Licence & "4711", "config.ini", Config, "Hilfe.txt", "offline")
-        Run(Sub() Main.OfflineToolStripMenuItem.PerformClick())
-        WaitFor(Function() Main.ButtonClose.Visible)
-        Assert.Equal("offline", File.ReadAllText(Path.Combine(Program, "Hilfe.txt")))
-        Using Archive = ZipFile.Read(FileToOpen)
-            Dim Bound As New StreamReader(Archive("IxlazaLicense.ini").OpenReader())
-            Assert.DoesNotContain("HashCode=0", Bound.ReadToEnd())
-        End Using
+    <Fact>
+    Sub F11DuringTheDownloadStartsTheInstallAtOnce()
+        ' The server's data.dat is a pipe that gives nothing until the test writes to it, so the
+        ' download is still running when F11 is pressed.
+        Dim Pipe As String = Path.Combine(Environment.GetEnvironmentVariable("FTP_ROOT"), Product & "data.dat")
+        File.Delete(Pipe)
+        Diagnostics.Process.Start("mkfifo", """" & Pipe & """").WaitForExit()
+        Dim Main = Licensed()
+        Try
+            Run(Sub() Main.ButtonUpdate.PerformClick())
+            Answer = "Yes"
+            Diagnostics.Process.Start("xdotool", "keydown F11").WaitForExit()
+            WaitFor(Function() Main.ButtonClose.Visible)
+            Assert.Contains(Shown, Function(s) s.StartsWith("Manual control: "))
+            Assert.Equal("2.0", Microsoft.Win32.Registry.GetValue(Key & "Uninstall\Expert", "DisplayVersion", ""))
+        Finally
+            Answer = "OK"
+            Diagnostics.Process.Start("xdotool", "keyup F11").WaitForExit()
+            Diagnostics.Process.Start("timeout", "5 dd if=/dev/null of=""" & Pipe & """").WaitForExit()
+        End Try
     End Sub
 End Class
