@@ -14,7 +14,7 @@ trap 'kill $server; rm -rf "$work"' EXIT
 # The Windows folders that the program names with a drive letter, as folders of that name here.
 mkdir -p "$work/Temp" "$work/"'C:\Users\Public\Desktop' "$work/"'C:\ProgramData\Microsoft\Windows\Start Menu\Programs\Startup'
 status=0
-(cd "$work" && WORK="$work" FTP_ROOT="$work/updates" TEMP="$work/Temp" STUBS_LOG="$work/stubs.log" PATH="$root/stubs/bin:$PATH" \
+(cd "$work" && HOME="$work" WORK="$work" FTP_ROOT="$work/updates" TEMP="$work/Temp" STUBS_LOG="$work/stubs.log" PATH="$root/stubs/bin:$PATH" \
   timeout 1200 xvfb-run -a $xunit "$root/tests/AppTests/bin/Debug/net48/AppTests.dll" -parallel none -noshadow) || status=1
 HOME="$work" $xunit "$root/tests/UpdateManager.Tests/bin/Debug/net48/UpdateManager.Tests.dll" || status=1
 exit $status

@@ -770,6 +770,10 @@ Public Class FormMain
 
     End Function
 
+    ''' <summary>
+    ''' Fetches the product's config.ini to VersionDataAppConfigLocation. n = 1: the user asked, so a
+    ''' message says why there is none; n = 2: the check at start, so only the status line says it.
+    ''' </summary>
     Public Function Downloadinfo(ByVal n As Integer) As Boolean
         Dim Lng As String = ""
         If My.Settings.SoftwareLngVersion.NativeName = CultureInfo.GetCultureInfo("de-DE").NativeName Then
@@ -800,6 +804,11 @@ Public Class FormMain
         Return False
     End Function
 
+    ''' <summary>
+    ''' The self-update: a newer version on the server is fetched and handed to the Windows Installer,
+    ''' and the program closes. n = 1 (the menu) tells when there is none or the server fails; n = 2
+    ''' (the start) says nothing then.
+    ''' </summary>
     Public Sub MeUpdate(ByVal n As Integer)
         If DeleteVersionFile() = False Then Exit Sub
         Try
