@@ -62,7 +62,8 @@ Public Class UpdateTests
     End Function
 
     Private Function Said() As String
-        Return File.ReadAllText(Environment.GetEnvironmentVariable("STUBS_LOG"))
+        Dim Log As String = Environment.GetEnvironmentVariable("STUBS_LOG")
+        Return If(File.Exists(Log), File.ReadAllText(Log), "")
     End Function
 
     <Fact>
