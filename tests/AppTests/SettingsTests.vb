@@ -33,6 +33,18 @@ Public Class SettingsTests
         End Try
     End Sub
 
+    ' The shutdown saves My.Settings, the next start reads them back: the FTP settings keep their values.
+    <Fact>
+    Sub FtpSettingsOutlastTheSaveAtExit()
+        Dim Settings = My.MySettings.Default
+        Settings.Reload()
+        Dim Before = {Settings.FTPadresse, Settings.FTPVersion, Settings.FTPusername, Settings.FTPpassword}
+        Settings.Save()
+        Settings.Reload()
+        Assert.Equal(Before, {Settings.FTPadresse, Settings.FTPVersion, Settings.FTPusername, Settings.FTPpassword})
+        Assert.DoesNotContain("", Before)
+    End Sub
+
     <Fact>
     Sub BetaAndPingAreStoredAndReadBack()
         Dim Main = NewMain()
