@@ -43,6 +43,8 @@ namespace UpdateManager.Tests
             Assert.Equal(fx.Home, fx.FirstRoot);
             Assert.True(fx.FirstUseMadeBaseFolders);
             Assert.Contains("/dev/ttyUSB0", GetSerialPortNames());
+            Environment.SetEnvironmentVariable("USER", null);
+            Assert.NotNull(GetRemovableDrives());
             if (!File.Exists("/etc/raven/version"))
                 Assert.Equal(new Version(0, 0, 0), SpitfireOSVersion);
         }
@@ -153,6 +155,17 @@ namespace UpdateManager.Tests
             var s = new Software { Id = id, LocalInstallerVersion = V(local), RemoteInstallerVersion = V(remote) };
             Assert.Equal(latest, s.LatestVersion);
             Assert.Equal(download, s.DownloadRequired);
+        }
+
+        [Fact]
+        public void DownloadRequiredFollowsTheLastRead()
+        {
+            var s = new Software { LocalInstallerVersion = V("1.2.3"), RemoteInstallerVersion = V("1.3.0") };
+            Assert.Equal("1.3.0", s.LatestVersion);
+            Assert.True(s.DownloadRequired);
+            s.LocalInstallerVersion = V("1.3.0");
+            Assert.Equal("1.3.0", s.LatestVersion);
+            Assert.False(s.DownloadRequired);
         }
 
         [Theory]

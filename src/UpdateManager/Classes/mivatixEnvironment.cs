@@ -583,6 +583,7 @@ namespace UpdateManager.Classes
 
             if (RunningPlatform == Platform.Windows)
             {
+                AutoDetectDataStructure();
                 foreach (DriveInfo drive in DriveInfo.GetDrives())
                 {
                     if (drive.DriveType != DriveType.Removable)
@@ -603,9 +604,8 @@ namespace UpdateManager.Classes
             }
             else if (RunningPlatform == Platform.Linux) 
             {
-                // Tries /media/<USER> first; if USER is unset, Path.Combine receives null and
-                // throws.
-                string mediaPath = Path.DirectorySeparatorChar + Path.Combine("media", Environment.GetEnvironmentVariable("USER"));
+                // Tries /media/<user name> first.
+                string mediaPath = Path.DirectorySeparatorChar + Path.Combine("media", Environment.UserName);
                 if (!Directory.Exists(mediaPath))
                 {
                     mediaPath = Path.DirectorySeparatorChar + "media";                    

@@ -108,6 +108,7 @@ namespace UpdateManager.Classes
         {
             get
             {
+                this.DownloadRequired = false;
                 // With no local or remote installer known, "-" is returned; IsUptodate relies on
                 // this marker.
                 if (this.LocalInstallerVersion.Equals(this.nv) && this.RemoteInstallerVersion.Equals(this.nv))
@@ -117,8 +118,7 @@ namespace UpdateManager.Classes
                 
                 if (this.LocalInstallerVersion.Equals(nv))
                 {
-                    // A side effect of reading this property: DownloadRequired is only ever set to
-                    // true here and is never reset.
+                    // A side effect of reading this property: DownloadRequired follows the last read.
                     this.DownloadRequired = true;
                     return RemoteInstallerVersion.ToString(buildPosition);
                 }
