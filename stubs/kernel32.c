@@ -1,7 +1,7 @@
 /* Stand-in for kernel32.dll's GetPrivateProfileStringA and WritePrivateProfileStringA, as
- * ModuleINIScript declares them (VB's "As Long" is 64-bit): reads and writes INI files as Windows
- * does. Section and key names match without regard to case, values are trimmed, a missing key
- * gives the default, and a write replaces or adds its line and keeps all others.
+ * ModuleINIScript declares them: reads and writes INI files as Windows does. Section and key names
+ * match without regard to case, values are trimmed, a missing key gives the default, and a write
+ * replaces or adds its line and keeps all others.
  * Paths arrive as Windows writes them: backslashes as separators, and names whose case may differ
  * from the one on disk. Mono's own file calls take a backslash as part of a name, so a file made
  * by them under the same string (a download, say) is found too; when both exist the newer is it. */
@@ -142,8 +142,8 @@ static int key_line(const char *start, const char *end, const char **key, const 
     return 1;
 }
 
-long GetPrivateProfileStringA(const char *lpAppName, const char *lpKeyName, const char *lpDefault,
-                              char *lpReturnedString, long nSize, const char *lpFileName)
+int GetPrivateProfileStringA(const char *lpAppName, const char *lpKeyName, const char *lpDefault,
+                             char *lpReturnedString, int nSize, const char *lpFileName)
 {
     char path[PATH_MAX], *text = NULL;
     const char *found = NULL, *found_end = NULL;
@@ -194,13 +194,13 @@ long GetPrivateProfileStringA(const char *lpAppName, const char *lpKeyName, cons
     memcpy(lpReturnedString, found, count);
     lpReturnedString[count] = 0;
     free(text);
-    return (long)chars;
+    return (int)chars;
 }
 
 /* A NULL key removes the section, a NULL string the key; otherwise the key's line is replaced,
  * or added after the last line of its section, or with a new section at the end of the file.
  * The file keeps its line ends (CRLF for a new one). */
-long WritePrivateProfileStringA(const char *lpAppName, const char *lpKeyName, const char *lpString, const char *lpFileName)
+int WritePrivateProfileStringA(const char *lpAppName, const char *lpKeyName, const char *lpString, const char *lpFileName)
 {
     char path[PATH_MAX], *text, **lines, *entry = NULL;
     const char *eol, *name, *name_end, *value;

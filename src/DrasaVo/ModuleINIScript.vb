@@ -7,7 +7,7 @@ Module ModuleINIScript
     ''' The return value is checked against 1 in WriteINI to decide whether to show the failure
     ''' message.
     ''' </summary>
-    Private Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Long
+    Private Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
 
     '-------------------------------------------
     ' WriteINI procedure writes the val variable to the PathToINI file in [sPart] section with sName as a key.
@@ -24,16 +24,18 @@ Module ModuleINIScript
         If (result <> 1) Then
             MsgBox("WriteINI cannot write data in INI file:" & vbCrLf & sNameINI & vbCrLf & "-------------------" & vbCrLf & "[" & sPart & "]" & vbCrLf & sName & "=" & val)
         End If
-' Runtime errors jump here and end the procedure without any message.
+        Exit Sub
+' Runtime errors jump here and are reported by a message box.
 ErrorHandler:
+        MsgBox("WriteINI:" & vbCrLf & "#" & Err.Number & " " & Err.Description, MsgBoxStyle.Critical)
     End Sub
 
     Private Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, _
                                                                                                      ByVal lpKeyName As String, _
                                                                                                      ByVal lpDefault As String, _
                                                                                                      ByVal lpReturnedString As String, _
-                                                                                                     ByVal nSize As Long, _
-                                                                                                     ByVal lpFileName As String) As Long
+                                                                                                     ByVal nSize As Integer, _
+                                                                                                     ByVal lpFileName As String) As Integer
 
     '-------------------------------------------
     ' ReadINI procedure reads data from the PathToINI file of [sPart] section with sName as a key and returns the data.
