@@ -337,11 +337,13 @@ Public Class FormMain
         Catch ex As Exception
         End Try
 
-        If (ProgressBar1.Value = ProgressBar1.Maximum) And (StartInstallManuall <> True) Then
+    End Sub
+
+    Private Sub WC_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles WC.DownloadFileCompleted
+        If (e.Error Is Nothing) And (StartInstallManuall <> True) Then
             ProgressBar1.Value = ProgressBar1.Maximum
             GetForStartInstallWork()
         End If
-
     End Sub
 
     Public Sub GetForStartInstallWork()
@@ -386,6 +388,7 @@ Public Class FormMain
                 If result = DialogResult.OK Then
                 ElseIf (result = DialogResult.No) Or (result = DialogResult.Cancel) Then
                     Me.Close()
+                    Exit Sub
                 End If
 
             End Using
@@ -427,6 +430,15 @@ Public Class FormMain
         End If
 
 
+    End Sub
+
+    ' Changes the window from the extraction threads on the window's own thread.
+    Private Sub RunOnUiThread(ByVal Change As MethodInvoker)
+        If InvokeRequired Then
+            Invoke(Change)
+        Else
+            Change()
+        End If
     End Sub
 
     Private Sub SetProgressBars()
@@ -518,7 +530,7 @@ Public Class FormMain
                     Next CollectIndex
                 Next Zaehler2
             Catch ex As Exception
-                LabelStatus.Text = My.Resources.MyStrings.DeleteShortcutProblem
+                RunOnUiThread(Sub() LabelStatus.Text = My.Resources.MyStrings.DeleteShortcutProblem)
             End Try
         Next Zaehler
 
@@ -576,11 +588,11 @@ Public Class FormMain
 
                 Dim info As New FileInfo(FilesListCollection(CollectIndex))
 
-                If info.Extension = "lnk" Then
+                If info.Extension = ".lnk" Then
                     If LinkTargetpath = GetLinkDestination(info.FullName) _
                         Or (My.Computer.Registry.GetValue(ProgrammInstallPath, "Base", "Start IXLAZA Software.bat") = GetLinkDestination(info.FullName)) Then
                         Try
-                            File.Delete(GetLinkDestination(info.FullName))
+                            File.Delete(info.FullName)
                         Catch ex As Exception
                         End Try
                     End If
@@ -618,18 +630,19 @@ Public Class FormMain
                     For Each e In zip1
                         zip1.Password = ZipPassword
                         Try
-                            LabelStatus.Text = My.Resources.MyStrings.UnZip4 & e.FileName & My.Resources.MyStrings.UnZip5 & TargetDirectory
+                            RunOnUiThread(Sub() LabelStatus.Text = My.Resources.MyStrings.UnZip4 & e.FileName & My.Resources.MyStrings.UnZip5 & TargetDirectory)
                         Catch ex As Exception
 
                         End Try
 
+                        Dim Extension As String = ""
                         Try
-                            e.FileName.Substring(e.FileName.Length - 4, 4)
+                            Extension = e.FileName.Substring(e.FileName.Length - 4, 4)
                         Catch ex As Exception
 
                         End Try
 
-                        If e.FileName <> ".tmp" Then
+                        If Extension <> ".tmp" Then
                             e.Extract(TargetDirectory, Overwrite)
 
                         End If
@@ -637,18 +650,22 @@ Public Class FormMain
                 End Using
 
             Catch zip1Ex As Exception
+                RestoreBase()
+                Throw
             End Try
 
             System.Threading.Thread.Sleep(500)
-            LabelStatus.Text = My.Resources.MyStrings.UnZipOk
-            PictureBoxStatus.Image = My.Resources.preloader03
+            RunOnUiThread(Sub()
+                              LabelStatus.Text = My.Resources.MyStrings.UnZipOk
+                              PictureBoxStatus.Image = My.Resources.preloader03
+                          End Sub)
 
             Try
                 My.Computer.Registry.SetValue(InstallPropertiesRegistry & InstallPropertiesID & "\InstallProperties", PathVersionValue, MyNewVersion)
                 My.Computer.Registry.SetValue(InstallPropertiesRegistry & InstallPropertiesID & "\InstallProperties", PathOfficialNameValue, OfficialName)
-                LabelStatus.Text = My.Resources.MyStrings.RegistrOK
+                RunOnUiThread(Sub() LabelStatus.Text = My.Resources.MyStrings.RegistrOK)
             Catch ex As Exception
-                LabelStatus.Text = My.Resources.MyStrings.RegistrNotOk
+                RunOnUiThread(Sub() LabelStatus.Text = My.Resources.MyStrings.RegistrNotOk)
             End Try
 
             System.Threading.Thread.Sleep(1000)
@@ -656,15 +673,15 @@ Public Class FormMain
             Try
                 My.Computer.Registry.SetValue(UninstallPropertiesRegistry & UninstallPropertiesRegistryID, PathVersionValue, MyNewVersion)
                 My.Computer.Registry.SetValue(UninstallPropertiesRegistry & UninstallPropertiesRegistryID, PathOfficialNameValue, OfficialName)
-                LabelStatus.Text = My.Resources.MyStrings.RegistrOK
+                RunOnUiThread(Sub() LabelStatus.Text = My.Resources.MyStrings.RegistrOK)
             Catch ex As Exception
-                LabelStatus.Text = My.Resources.MyStrings.RegistrNotOk
+                RunOnUiThread(Sub() LabelStatus.Text = My.Resources.MyStrings.RegistrNotOk)
             End Try
 
             System.Threading.Thread.Sleep(1000)
 
             Try
-                LabelStatus.Text = My.Resources.MyStrings.BaseRestore
+                RunOnUiThread(Sub() LabelStatus.Text = My.Resources.MyStrings.BaseRestore)
             Catch ex As Exception
             End Try
 
@@ -682,32 +699,35 @@ Public Class FormMain
                 GetDirectoryFilesListAndDelete(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders", "Desktop", "C:\Users\Public\Desktop"), ProgrammInstallPath)
 
             Catch ex As Exception
-                LabelStatus.Text = My.Resources.MyStrings.DeleteShortcutProblem
+                RunOnUiThread(Sub() LabelStatus.Text = My.Resources.MyStrings.DeleteShortcutProblem)
             End Try
             System.Threading.Thread.Sleep(1000)
             DeleteAllLnk()
             System.Threading.Thread.Sleep(1000)
             CreateShortcut()
             System.Threading.Thread.Sleep(1000)
-            LabelStatus.Text = My.Resources.MyStrings.Finish
-            PictureBoxStatus.Image = My.Resources.Main_Logo
-            Try
-                ProgressBar1.Visible = False
-            Catch ex As Exception
-            End Try
-            ButtonOnOff(True)
+            RunOnUiThread(Sub()
+                              LabelStatus.Text = My.Resources.MyStrings.Finish
+                              PictureBoxStatus.Image = My.Resources.Main_Logo
+                              Try
+                                  ProgressBar1.Visible = False
+                              Catch ex As Exception
+                              End Try
+                              ButtonOnOff(True)
 
-            ButtonUpdate.Visible = False
-            ButtonClose.Visible = True
+                              ButtonUpdate.Visible = False
+                              ButtonClose.Visible = True
+                          End Sub)
         Catch ex As Exception
             MsgBox("MyExtract->Using zip1: " & ex.Message)
+            RunOnUiThread(Sub() ButtonOnOff(True))
         End Try
     End Sub
 
     Public Sub RestoreBase()
 
         Try
-            If File.Exists(ProgrammPath & "\Base\BASEUSER.FDB") Then
+            If File.Exists(DirToCopyBackup & "\BASEUSER.FDB") Then
                 File.Delete(ProgrammPath & "\Base\BASEUSER.FDB")
             End If
 
@@ -715,9 +735,9 @@ Public Class FormMain
                                           DirToCopyBackup & "\BASEUSER.FDB",
                                           ProgrammPath & "\Base\BASEUSER.FDB",
                                           FileIO.UIOption.AllDialogs,
-                                          FileIO.UICancelOption.DoNothing)
+                                          FileIO.UICancelOption.ThrowException)
 
-            LabelStatus.Text = "Baseuser Backup wiederherstellen" & ",  " & "Status: Ok"
+            RunOnUiThread(Sub() LabelStatus.Text = "Baseuser Backup wiederherstellen" & ",  " & "Status: Ok")
 
             Try
                 File.Delete(DirToCopyBackup & "\BASEUSER.FDB")
@@ -857,7 +877,7 @@ Public Class FormMain
                 End If
 
             Catch ex As Exception
-
+                LabelStatus.Text = LabelStatus.Text & " - " & ex.Message
             End Try
         End If
 
@@ -933,7 +953,10 @@ Public Class FormMain
 
         End Try
 
-        If ProgressBar1.Value = ProgressBar1.Maximum Then
+    End Sub
+
+    Private Sub WCInstallPack_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs) Handles WCInstallPack.DownloadFileCompleted
+        If e.Error Is Nothing Then
             ProgressBar1.Value = 0
             ProgressBar1.Maximum = 100
             Refresh()
@@ -953,37 +976,45 @@ Public Class FormMain
 
         Dim Overwrite = ExtractExistingFileAction.OverwriteSilently
         Dim ZipInstallPackReadFile As String
-        Using zip1 As ZipFile = ZipFile.Read(MyInstallPackLocation)
-            AddHandler zip1.ExtractProgress, AddressOf MyExtractProgress
-            Dim ZipInstallPackSaveFolder As String = WorkLocation & " \TempSoftware"
-            If Not Directory.Exists(ZipInstallPackSaveFolder) Then
-                Directory.CreateDirectory(ZipInstallPackSaveFolder)
+        Try
+            Using zip1 As ZipFile = ZipFile.Read(MyInstallPackLocation)
+                AddHandler zip1.ExtractProgress, AddressOf MyExtractProgress
+                Dim ZipInstallPackSaveFolder As String = WorkLocation & " \TempSoftware"
+                If Not Directory.Exists(ZipInstallPackSaveFolder) Then
+                    Directory.CreateDirectory(ZipInstallPackSaveFolder)
+                End If
+
+                Dim e As ZipEntry
+
+                For Each e In zip1
+
+                    zip1.Password = ZipPassword
+                    e.Extract(ZipInstallPackSaveFolder, Overwrite)
+
+                Next
+
+            End Using
+
+            If Downloadinfo(1) = True Then
+                ZipInstallPackReadFile = WorkLocation & " \TempSoftware\" & ReadINI(VersionDataAppConfigLocation, "SoftwareValues", "InstallPack")
+
+                MsgBox(My.Resources.MyStrings.ImNeedCloseForInstallSoftware, MsgBoxStyle.Information + MsgBoxStyle.SystemModal)
+
+                'Call the program:
+                Dim MyProcess As New Process()
+                MyProcess.StartInfo.FileName = ZipInstallPackReadFile
+                MyProcess.StartInfo.Arguments = "/qb"
+                MyProcess.Start()
+
+                CloseProgram = True
             End If
-
-            Dim e As ZipEntry
-
-            For Each e In zip1
-
-                zip1.Password = ZipPassword
-                e.Extract(ZipInstallPackSaveFolder, Overwrite)
-
-            Next
-
-        End Using
-
-        If Downloadinfo(1) = True Then
-            ZipInstallPackReadFile = WorkLocation & " \TempSoftware\" & ReadINI(VersionDataAppConfigLocation, "SoftwareValues", "InstallPack")
-
-            MsgBox(My.Resources.MyStrings.ImNeedCloseForInstallSoftware, MsgBoxStyle.Information + MsgBoxStyle.SystemModal)
-
-            'Call the program:
-            Dim MyProcess As New Process()
-            MyProcess.StartInfo.FileName = ZipInstallPackReadFile
-            MyProcess.StartInfo.Arguments = "/qb"
-            MyProcess.Start()
-
-            CloseProgram = True
-        End If
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            RunOnUiThread(Sub()
+                              LabelStatus.Text = ""
+                              ButtonOnOff(True)
+                          End Sub)
+        End Try
 
     End Sub
 
@@ -1220,11 +1251,11 @@ Public Class FormMain
             MsgBox(ex.Message)
 
             Dim fr As FtpWebResponse = CType(ex.Response, FtpWebResponse)
-            If FtpStatusCode.ActionNotTakenFileUnavailable = fr.StatusCode Then
-                Return False
-            End If
+            If fr IsNot Nothing Then fr.Close()
+            Return False
         End Try
 
+        response.Close()
         Return True
     End Function
 

@@ -94,6 +94,14 @@ Public Class SettingsTests
                                   Return My.Resources.MyStrings.KeyInvalid
                               End Using
                           End Function))
+        ' A refused login or no connection is no language the server holds.
+        Run(Sub()
+                Main.WebClientPassword = "falsch"
+                My.MyProject.Forms.FormSecurity.CheckAvailableLng()
+                Main.WebClientPassword = My.MySettings.Default.FTPpassword
+            End Sub)
+        Assert.Equal({"False", "False"}, {Read(Function() Main.DeLng), Read(Function() Main.EngLng)})
+        Assert.False(Read(Function() Main.CheckIfFtpFileExists("ftp://localhost:1/config.ini")))
         My.MySettings.Default.SoftwareLngVersion = Globalization.CultureInfo.GetCultureInfo("de-DE")
     End Sub
 End Class

@@ -84,8 +84,14 @@ Public Class UpdateTests
     Sub UpdateInstallsTheFilesTheVersionAndTheDatabase()
         Zip(Path.Combine(Environment.GetEnvironmentVariable("FTP_ROOT"), Product & "data.dat"), "Expert.exe", "neu", "\Base\BASEUSER.FDB", "leer")
         Dim Main = Licensed()
-        Run(Sub() Main.ButtonUpdate.PerformClick())
-        WaitFor(Function() Main.ButtonClose.Visible)
+        ' The extraction thread changes the window only through the window's own thread.
+        Control.CheckForIllegalCrossThreadCalls = True
+        Try
+            Run(Sub() Main.ButtonUpdate.PerformClick())
+            WaitFor(Function() Main.ButtonClose.Visible)
+        Finally
+            Control.CheckForIllegalCrossThreadCalls = False
+        End Try
         Assert.Empty(Shown)
         Assert.Equal(Strings.Finish, Read(Function() Main.LabelStatus.Text))
         Assert.Equal("Nutzer", File.ReadAllText(Program & "/\Base\BASEUSER.FDB"))
@@ -96,9 +102,43 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Sub AFailedBackupKeepsTheDatabaseOrEndsTheUpdate()
+        Zip(Path.Combine(Environment.GetEnvironmentVariable("FTP_ROOT"), Product & "data.dat"), "Expert.exe", "neu")
+        ' A folder where the backup belongs: the backup fails. Mono copies into a folder, so it
+        ' holds a folder of the database's own name too.
+        Dim Blocker As String = Path.Combine(Environment.GetEnvironmentVariable("WORK"), "C:\Users\Public\Desktop\%Baseuser Backup\BASEUSER.FDB")
+        Directory.CreateDirectory(Path.Combine(Blocker, "\Base\BASEUSER.FDB"))
+        Try
+            Dim Main = Licensed()
+            Answer = "Cancel"
+            Run(Sub() Main.ButtonUpdate.PerformClick())
+            WaitFor(Function() Main.IsDisposed)
+            Thread.Sleep(4000)
+            Assert.Single(Shown)
+            Assert.Equal("alt", File.ReadAllText(Path.Combine(Program, "Expert.exe")))
+            Answer = "OK"
+            Main = Licensed()
+            Run(Sub() Main.ButtonUpdate.PerformClick())
+            WaitFor(Function() Main.ButtonClose.Visible)
+            Assert.Equal("neu", File.ReadAllText(Path.Combine(Program, "Expert.exe")))
+            Assert.Equal("Nutzer", File.ReadAllText(Program & "/\Base\BASEUSER.FDB"))
+            Assert.Contains(Shown, Function(s) s.Contains(Strings.ErrorRestoreBase))
+        Finally
+            Answer = "OK"
+            Directory.Delete(Blocker, True)
+        End Try
+    End Sub
+
+    <Fact>
     Sub ReinstallStartsTheInstallerOfThePackAndCloses()
-        Zip(Path.Combine(Environment.GetEnvironmentVariable("FTP_ROOT"), Product & "InstallPack.dat"), "Setup.msi", "Installer")
+        Dim Pack As String = Path.Combine(Environment.GetEnvironmentVariable("FTP_ROOT"), Product & "InstallPack.dat")
         Dim Main = Licensed()
+        ' A pack that is no archive is told, and the reinstall can be asked again.
+        Serve(Product & "InstallPack.dat", "kein Archiv")
+        Run(Sub() Main.NeuInstallierenMeineIXLAZASoftwareToolStripMenuItem.PerformClick())
+        WaitFor(Function() Main.NeuInstallierenMeineIXLAZASoftwareToolStripMenuItem.Enabled And Shown.Count > 0)
+        Assert.False(Read(Function() Main.IsDisposed))
+        Zip(Pack, "Setup.msi", "Installer")
         Run(Sub() Main.NeuInstallierenMeineIXLAZASoftwareToolStripMenuItem.PerformClick())
         WaitFor(Function() Main.IsDisposed)
         WaitFor(Function() Said().Contains("Setup.msi /qb"))
@@ -136,7 +176,7 @@ Public Class UpdateTests
         Assert.True(Read(Function() Main.TimerDeleteFile.Enabled))
         Assert.Empty(Shown)
         Directory.Delete(Program, True)
-        WaitFor(Function() Not Main.TimerDeleteFile.Enabled)
+        WaitFor(Function() Not Main.TimerDeleteFile.Enabled And Shown.Count > 0)
         Assert.Single(Shown, Function(s) s.EndsWith(ListInfo.GetProgrammName(1, "Deutsch") & Strings.DeleteEnd))
     End Sub
 
@@ -163,9 +203,11 @@ Public Class UpdateTests
             Run(Sub() Main.ButtonUpdate.PerformClick())
             Answer = "Yes"
             Diagnostics.Process.Start("xdotool", "keydown F11").WaitForExit()
-            WaitFor(Function() Main.ButtonClose.Visible)
+            ' The install starts on the unfinished file: its extraction fails, and that is told.
+            WaitFor(Function() Main.ButtonUpdate.Enabled And Shown.Any(Function(s) s.Contains("MyExtract")))
             Assert.Contains(Shown, Function(s) s.StartsWith("Manual control: "))
-            Assert.Equal("2.0", Microsoft.Win32.Registry.GetValue(Key & "Uninstall\Expert", "DisplayVersion", ""))
+            Assert.Equal("1.0", Microsoft.Win32.Registry.GetValue(Key & "Uninstall\Expert", "DisplayVersion", ""))
+            Assert.NotEqual(Strings.Finish, Read(Function() Main.LabelStatus.Text))
         Finally
             Answer = "OK"
             Diagnostics.Process.Start("xdotool", "keyup F11").WaitForExit()
