@@ -11,7 +11,7 @@ Module ModuleINIScript
 
     '-------------------------------------------
     ' WriteINI procedure writes the val variable to the PathToINI file in [sPart] section with sName as a key.
-    ' If the file exists, it already must contain the sPart section.
+    ' A missing file or section is created.
     '-------------------------------------------
     Sub WriteINI(ByVal PathToINI As String, ByVal sPart As String, ByVal sName As String, ByVal val As String)
         Dim result As Integer
