@@ -12,7 +12,7 @@ Public Class FormSecurity
         CheckPresenceDeviceKey(True)
     End Sub
 
-    Private Sub FormSecurity_Closed(sender As System.Object, e As System.EventArgs) Handles Me.Closing
+    Private Sub FormSecurity_Closing(sender As System.Object, e As System.EventArgs) Handles Me.Closing
         ' The status is only set when no software was detected. A failed ping is reported ahead of
         ' an invalid key.
         If FormMain.MySoftware = 0 Then
@@ -166,7 +166,7 @@ Public Class FormSecurity
 
     End Sub
 
-    Private Sub ComboBoxLocalis_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboBoxVersion.SelectedIndexChanged
+    Private Sub ComboBoxVersion_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboBoxVersion.SelectedIndexChanged
 
     End Sub
 End Class
