@@ -1,6 +1,6 @@
 ' Stand-in for the COM object "Scripting.FileSystemObject" (Scripting Runtime), with only what
 ' FormMain.GetFreeSpace and System_Info.GetDriveSerial call: Drives (IsReady, DriveLetter,
-' FreeSpace, VolumeName) and GetDrive(...).SerialNumber. Linux has one tree instead of drive
+' FreeSpace) and GetDrive(...).SerialNumber. Linux has one tree instead of drive
 ' letters: its root is the one drive, with "/" as its letter (the first character of a full path,
 ' as GetFreeSpace compares it); "C:", the Windows system drive, names it too.
 Imports System.IO
@@ -39,12 +39,6 @@ Public Class FsoDrive
     Public ReadOnly Property FreeSpace As Long
         Get
             Return Root.AvailableFreeSpace
-        End Get
-    End Property
-
-    Public ReadOnly Property VolumeName As String
-        Get
-            Return Root.VolumeLabel
         End Get
     End Property
 

@@ -161,21 +161,18 @@ Public Class FormMain
 
     Public Function GetFreeSpace(VolumePath)
 
-        Dim FindDriveLetter As Object = VolumePath
-        FindDriveLetter = FindDriveLetter(0)
-        Dim DriveLetter As Object = Nothing
-        Dim VolumeName As Object = Nothing
+        Dim FindDriveLetter As Object = VolumePath(0)
+        Dim Drive As Object = Nothing
 
-        Dim VolSerial As Long = 0
-        For Each DriveLetter In CreateObject("Scripting.FileSystemObject").Drives
-            If DriveLetter.IsReady Then
-                If DriveLetter.DriveLetter = FindDriveLetter Then
-                    VolSerial = CLng(DriveLetter.FreeSpace)
-                    VolumeName = DriveLetter.VolumeName
+        Dim FreeSpace As Long = 0
+        For Each Drive In CreateObject("Scripting.FileSystemObject").Drives
+            If Drive.IsReady Then
+                If Drive.DriveLetter = FindDriveLetter Then
+                    FreeSpace = CLng(Drive.FreeSpace)
                 End If
             End If
         Next
-        Return VolSerial
+        Return FreeSpace
     End Function
 
     Private Sub SicherheitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SicherheitToolStripMenuItem.Click
