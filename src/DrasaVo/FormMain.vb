@@ -508,7 +508,7 @@ Public Class FormMain
                     Dim ListingCollection As New Collection
 
                     Dim GetAllFiles() As String = Directory.GetFiles(ArrayLnkLocationPath(Zaehler2))
-                    Array.ForEach(GetAllFiles.Select(Function(getfiles) getfiles).ToArray,
+                    Array.ForEach(GetAllFiles,
                                   Sub(f)
                                       ListingCollection.Add(f)
                                   End Sub)
@@ -549,7 +549,7 @@ Public Class FormMain
 
             Dim ListingCollection As New Collection
             Dim GetAllFiles() As String = Directory.GetFiles(DirectoryLocation)
-            Array.ForEach(GetAllFiles.Select(Function(getfiles) getfiles).ToArray,
+            Array.ForEach(GetAllFiles,
                           Sub(f)
                               ListingCollection.Add(f)
                           End Sub)
@@ -602,15 +602,7 @@ Public Class FormMain
     End Sub
 
     Public Function GetLinkDestination(ByVal LinkLocation)
-        Dim shell As Object
-        shell = CreateObject("WScript.Shell")
-
-        Dim linkresult As Object
-        linkresult = shell.createshortcut(LinkLocation)
-        Dim targetname As Object
-        targetname = linkresult.targetpath
-
-        Return targetname
+        Return CreateObject("WScript.Shell").CreateShortcut(LinkLocation).TargetPath
     End Function
 
 

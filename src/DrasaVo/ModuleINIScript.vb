@@ -15,14 +15,12 @@ Module ModuleINIScript
     '-------------------------------------------
     Sub WriteINI(ByVal PathToINI As String, ByVal sPart As String, ByVal sName As String, ByVal val As String)
         Dim result As Integer
-        Dim sNameINI As String
         On Error GoTo ErrorHandler
 
-        sNameINI = PathToINI
-        result = WritePrivateProfileString(sPart, sName, val, sNameINI)
+        result = WritePrivateProfileString(sPart, sName, val, PathToINI)
         ' Failure is reported only by a message box, so callers get no error and carry on.
         If (result <> 1) Then
-            MsgBox("WriteINI cannot write data in INI file:" & vbCrLf & sNameINI & vbCrLf & "-------------------" & vbCrLf & "[" & sPart & "]" & vbCrLf & sName & "=" & val)
+            MsgBox("WriteINI cannot write data in INI file:" & vbCrLf & PathToINI & vbCrLf & "-------------------" & vbCrLf & "[" & sPart & "]" & vbCrLf & sName & "=" & val)
         End If
         Exit Sub
 ' Runtime errors jump here and are reported by a message box.
@@ -42,19 +40,15 @@ ErrorHandler:
     ' Returns [DefVal] if the value is empty.
     '-------------------------------------------
     Function ReadINI(ByVal PathToINI As String, ByVal sPart As String, ByVal sName As String, Optional ByVal DefVal As String = "") As String
-        Dim sNameINI As String
         Dim res As Integer
         Dim val As String
-        Dim part As String
 
         On Error GoTo ErrorHandler
-        sNameINI = PathToINI
         ' The API fills this preallocated buffer; passing 255 as the size leaves room for the
         ' terminating null, so longer values come back cut short.
         val = Space(256)
-        part = ""
         ' An empty default makes a missing key return 0 characters.
-        res = GetPrivateProfileString(sPart, sName, part, val, 255, sNameINI)
+        res = GetPrivateProfileString(sPart, sName, "", val, 255, PathToINI)
         ' res is the count of characters copied, so this drops the unused padding, e.g. "abc"
         ' gives res 3 and "abc".
         val = Left(val, res)

@@ -38,11 +38,11 @@ Module System_Info
     Friend Function GetMACAddress() As String
         Dim mc As ManagementClass = New ManagementClass("Win32_NetworkAdapterConfiguration")
         Dim moc As ManagementObjectCollection = mc.GetInstances()
-        Dim MACAddress As [String] = [String].Empty
+        Dim MACAddress As String = String.Empty
         For Each mo As ManagementObject In moc
             ' Only the first IP-enabled adapter's address is kept. The result stays empty if there
             ' is none.
-            If MACAddress.Equals([String].Empty) Then
+            If MACAddress.Equals(String.Empty) Then
                 If CBool(mo("IPEnabled")) Then
                     MACAddress = mo("MacAddress").ToString()
                 End If
