@@ -1329,7 +1329,7 @@ Public Class FormMain
         Dim PathRocketDockSettingsini As String = "C:\Program Files (x86)\RocketDock\Settings.ini"
 
         Try
-            My.Computer.FileSystem.RenameFile("C:\Program Files (x86)\RocketDock\Settings.ini", "SettingsTQQW.ini")
+            My.Computer.FileSystem.RenameFile(PathRocketDockSettingsini, "SettingsTQQW.ini")
             My.Computer.FileSystem.RenameFile("C:\Program Files (x86)\RocketDock\SettingsTQQW.ini", "Settings.ini")
             System.Threading.Thread.Sleep(500)
 

@@ -10,7 +10,7 @@ namespace UpdateManager.Classes
         #region private values
 
         // Null-version for comparison
-        private readonly Version nv = new Version(0, 0, 0);
+        private readonly Version nullVersion = new Version(0, 0, 0);
 
         #endregion
 
@@ -22,10 +22,10 @@ namespace UpdateManager.Classes
         /// </summary>
         public Software()
         {
-            this.InstalledVersion = new Version(0, 0, 0);
-            this.LocalInstallerVersion = new Version(0, 0, 0);
-            this.RemoteInstallerVersion = new Version(0, 0, 0);
-            this.RestoreInstallerVersion = new Version(0, 0, 0);
+            this.InstalledVersion = this.nullVersion;
+            this.LocalInstallerVersion = this.nullVersion;
+            this.RemoteInstallerVersion = this.nullVersion;
+            this.RestoreInstallerVersion = this.nullVersion;
         }
 
         #endregion
@@ -111,18 +111,18 @@ namespace UpdateManager.Classes
                 this.DownloadRequired = false;
                 // With no local or remote installer known, "-" is returned; IsUptodate relies on
                 // this marker.
-                if (this.LocalInstallerVersion.Equals(this.nv) && this.RemoteInstallerVersion.Equals(this.nv))
+                if (this.LocalInstallerVersion.Equals(this.nullVersion) && this.RemoteInstallerVersion.Equals(this.nullVersion))
                     return "-";
 
                 int buildPosition = Id == ProductIds.SpitfireOS ? 4 : 3;
                 
-                if (this.LocalInstallerVersion.Equals(nv))
+                if (this.LocalInstallerVersion.Equals(nullVersion))
                 {
                     // A side effect of reading this property: DownloadRequired follows the last read.
                     this.DownloadRequired = true;
                     return RemoteInstallerVersion.ToString(buildPosition);
                 }
-                else if (RemoteInstallerVersion.Equals(nv))
+                else if (RemoteInstallerVersion.Equals(nullVersion))
                     return LocalInstallerVersion.ToString(LocalInstallerVersion.Build == -1 ? 2 : buildPosition);
                 else if (this.RemoteInstallerVersion.CompareTo(this.LocalInstallerVersion) > 0)
                 {
@@ -159,7 +159,7 @@ namespace UpdateManager.Classes
         {
             get
             {
-                if (!this.RestoreInstallerVersion.Equals(new Version(0,0,0)))
+                if (!this.RestoreInstallerVersion.Equals(this.nullVersion))
                 {
                     // A restore is only offered when the restore installer is older than the
                     // installed version, for example restore 1.0.0 against installed 1.1.0.
