@@ -1,7 +1,7 @@
 Imports DrasaVo
 Imports Strings = My.Resources.MyStrings
 
-' J2 device key: the licence server refuses every number here.
+' The device key: the licence server refuses every number here.
 Public Class SecurityTests
     Public Sub New()
         SetRegistry("PING", True)

@@ -1,6 +1,6 @@
 Imports DrasaVo
 
-' J8 settings and J9 language.
+' The settings and the language.
 Public Class SettingsTests
     <Fact>
     Sub ApplyNeedsAllFourFieldsAndStoresThem()

@@ -1,7 +1,7 @@
 Imports DrasaVo
 Imports Strings = My.Resources.MyStrings
 
-' J1 start, J10 about, J12 exit; the forms and strings that the start needs.
+' The start, the about box and the exit; the forms and strings that the start needs.
 Public Class StartTests
     Public Sub New()
         SetRegistry("PING", True)

@@ -2,8 +2,8 @@ Imports DrasaVo
 Imports Ionic.Zip
 Imports Strings = My.Resources.MyStrings
 
-' J3 to J7 and J11 against the update server stand-in, behind the licence: each test sets
-' FormMain.MySoftware itself (product 1, version folder "Test").
+' The updates, the reinstall, the self-update and the removal against the update server stand-in,
+' behind the licence: each test sets FormMain.MySoftware itself (product 1, version folder "Test").
 Public Class UpdateTests
     Private Const Key As String = "HKEY_CURRENT_USER\Software\Testhaus\"
     Private Const Product As String = "UpdateMV/IxlazaHumanExpert/Test/"

@@ -1,4 +1,4 @@
-// L1 (MivatixEnvironment) and L2 (Software), on Linux under Mono.
+// MivatixEnvironment and Software, on Linux under Mono.
 using System;
 using System.IO;
 using UpdateManager.Classes;
